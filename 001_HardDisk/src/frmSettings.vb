@@ -401,8 +401,9 @@ Public Class frmSettings
                         If strDrivename(i).ToString = mbo("name") Then
                             ' The drive is not ready when no media is present, for example an
                             ' empty removable drive. That case sends the "not accessible" mail
-                            ' instead of a space check.
-                            If New IO.DriveInfo(strDrivename(i)).IsReady = True Then
+                            ' instead of a space check. The separator cut off at Save is put back,
+                            ' since the root "/" is saved as an empty name.
+                            If New IO.DriveInfo(strDrivename(i) & IO.Path.DirectorySeparatorChar).IsReady = True Then
                                 ' Disks that report no FreeSpace value are skipped without any
                                 ' mail.
                                 If mbo("FreeSpace") IsNot Nothing Then

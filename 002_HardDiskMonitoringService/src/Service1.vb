@@ -435,8 +435,9 @@ Public Class Service1
                         modpublic.ApplicationFlow("Value of arrVendorSpecific:" & VendorSpecificAttributes.ToString)
                         VendorSpecfic4 = attributeManagementObject("VendorSpecific4")
                         modpublic.ApplicationFlow("Value of arrVendorSpecific4:" & VendorSpecfic4.ToString)
+                        Exit For
                     Else
-                        ' After the loop, j is 1 plus the number of instances that did not match.
+                        ' After the loop, j is the position of the matching instance.
                         j = j + 1
                     End If
                 Next
@@ -448,6 +449,7 @@ Public Class Service1
                     If j = t Then
                         VendorSpecificThresh = threshManagementObject("VendorSpecific")
                         modpublic.ApplicationFlow("Value of arrReserved:" & VendorSpecificThresh.ToString)
+                        Exit For
                     Else
                         t = t + 1
                     End If

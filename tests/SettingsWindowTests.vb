@@ -1,0 +1,93 @@
+''' <summary>
+''' The Settings program's jobs, through the classes its handlers call: the handlers themselves end
+''' in modal message boxes.
+''' </summary>
+Public Class SettingsWindowTests
+
+    Private Shared ReadOnly Folder As String = Path.GetDirectoryName(GetType(HardDisk.clsSettings).Assembly.Location)
+
+    ''' <summary>Saves one settings row as frmSettings.assignvalues builds it, through clsSettings.Update.</summary>
+    Friend Shared Function SaveSettings(ByVal drivename As String, ByVal percent As String, Optional ByVal cc As String = "", Optional ByVal lastRun As String = "") As String
+        Directory.CreateDirectory(Path.Combine(Folder, "XML"))
+        Dim values As New Dictionary(Of String, String) From {{"servername", "testserver"}, {"devices", "-1"}, {"alertemail", "alerts@example.com"}, {"CC", cc}, {"smtpserver", "localhost"}, {"smtpusername", "monitor"}, {"dailyhours", "03"}, {"dailyminutes", "05"}, {"percent", percent}, {"drivename", drivename}}
+        Dim settings As New HardDisk.clsSettings()
+        settings.dtTable = OneRow(values, "servername devices alertemail CC BCC smtpserver smtpusername smtpuserpassword dailyhours dailyminutes dailyampm weeklyday weeklyhours weeklyminutes weeklyampm monthlyday monthlyhours monthlyminutes monthlyampm percent drivename")
+        settings.dtLastRun = OneRow(New Dictionary(Of String, String) From {{"LastRun", If(lastRun = "", Date.Now.AddHours(-2).ToString(), lastRun)}}, "LastRun")
+        settings.dtLastEventLog = OneRow(New Dictionary(Of String, String) From {{"EventLogDate", Date.Today.AddDays(-1) & " 03:05:00 "}}, "EventLogDate")
+        Return settings.Update()
+    End Function
+
+    Private Shared Function OneRow(ByVal values As Dictionary(Of String, String), ByVal columns As String) As DataTable
+        Dim table As New DataTable()
+        Dim row As DataRow
+        For Each column As String In columns.Split(" "c)
+            table.Columns.Add(column)
+        Next
+        row = table.NewRow()
+        For Each column As String In columns.Split(" "c)
+            row(column) = If(values.ContainsKey(column), values(column), "")
+        Next
+        table.Rows.Add(row)
+        Return table
+    End Function
+
+    Friend Shared Function LastLogEntry() As String
+        Dim log As String = File.ReadAllText(Path.Combine(Folder, "Log.txt"))
+        Return log.Substring(log.LastIndexOf("Exception List For Hard Disk Utility"))
+    End Function
+
+    <Fact>
+    Public Sub SaveWritesTheThreeFilesThatViewReadsBack()
+        Assert.Equal("", SaveSettings("-", "10 %", lastRun:=Date.Today.AddDays(-1) & " 03:05:00 "))
+
+        Dim settings As New HardDisk.clsSettings()
+        Assert.Equal("", settings.View())
+        Assert.Equal("alerts@example.com", settings.Alerttoemail)
+        Assert.Equal("", settings.CC)
+        Assert.Equal("localhost", settings.Smtpserver)
+        Assert.Equal("03", settings.DHours)
+        Assert.Equal("10 %", settings.Percent)
+        Assert.Equal("-", settings.Drivename)
+        Assert.Contains("<LastRun>" & Date.Today.AddDays(-1) & " 03:05:00 </LastRun>", File.ReadAllText(Path.Combine(Folder, "LastRun.xml")))
+        Assert.Contains("<EventLogDate>" & Date.Today.AddDays(-1) & " 03:05:00 </EventLogDate>", File.ReadAllText(Path.Combine(Folder, "EventLogEmail.xml")))
+    End Sub
+
+    <Fact>
+    Public Sub ViewOfAMissingSettingsFileReturnsTheErrorAndLogsIt()
+        File.Delete(Path.Combine(Folder, "XML", "Setting.xml"))
+
+        Dim result As String = New HardDisk.clsSettings().View()
+
+        Assert.Contains("Setting.xml", result)
+        Assert.Contains("Form Name : View settings", LastLogEntry())
+        Assert.Contains("Setting.xml", LastLogEntry())
+    End Sub
+
+    <Fact>
+    Public Sub TestMailReachesTheSmtpServerOnlyWithASender()
+        Using server As New SmtpSink()
+            Dim mail As New HardDisk.SendEMail()
+            Assert.Equal("", mail.sendMail("alerts@example.com", "Test Mail", "Please don't reply. This is test e-mail from Free Disk Alert utility.", "alerts@example.com", "", "copy@example.com", "localhost", "monitor", ""))
+            Assert.Equal("Please enter alert to email id", mail.sendMail("", "Test Mail", "body", "alerts@example.com", "", "", "localhost", "monitor", ""))
+
+            Assert.Equal(1, server.Messages.Count)
+            Assert.Contains("Subject:  Test Mail: ", server.Messages(0))
+            Assert.Contains("This is test e-mail from Free Disk Alert utility.", server.Messages(0))
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub DrivesMailsAMissingDriveAndADriveAtOrBelowTheThreshold()
+        Using server As New SmtpSink()
+            SaveSettings("--Q:", "100 %")
+            Call New HardDisk.frmSettings().drives()
+            Assert.Equal(2, server.Messages.Count)
+            Assert.Contains("Could not find Drive Q:", server.Messages(0))
+            Assert.Contains("testserver  Drive has less than 100 % free space", server.Messages(1))
+
+            SaveSettings("-", "0 %")
+            Call New HardDisk.frmSettings().drives()
+            Assert.Equal(2, server.Messages.Count)
+        End Using
+    End Sub
+End Class
