@@ -59,7 +59,7 @@ Namespace System.Management
             Dim file As String = Path.Combine(Path.GetDirectoryName(GetType(ManagementObjectSearcher).Assembly.Location), "WMI.xml")
             If Not IO.File.Exists(file) Then Return Nothing
             Dim data As New DataSet()
-            data.ReadXml(file, XmlReadMode.ReadSchema)
+            data.ReadXml(file)
             If Not data.Tables.Contains(className) Then Return Nothing
             Return data.Tables(className)
         End Function

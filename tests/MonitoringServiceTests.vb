@@ -101,4 +101,46 @@ Public Class MonitoringServiceTests
             Assert.DoesNotContain("free space", server.Messages(2))
         End Using
     End Sub
+
+    <Fact>
+    Public Sub ScheduledCheckSendsTheReportOnlyWhenTheDailySlotIsDue()
+        File.Delete(Path.Combine(Folder, "WMI.xml"))
+        Using server As New SmtpSink()
+            Dim service As Object = NewService()
+            Dim check As MethodInfo = service.GetType().GetMethod("Timer3_Elapsed", BindingFlags.NonPublic Or BindingFlags.Instance)
+            SettingsWindowTests.SaveSettings("-", "100 %", lastRun:=Date.Now.AddHours(-2).ToString())
+            check.Invoke(service, {Nothing, Nothing})
+            Assert.Empty(server.Messages)
+
+            SettingsWindowTests.SaveSettings("-", "100 %", lastRun:=Date.Now.AddHours(-30).ToString())
+            check.Invoke(service, {Nothing, Nothing})
+            Assert.Single(server.Messages)
+            Assert.Contains("<LastRun>" & Date.Today & " 03:05</LastRun>", File.ReadAllText(Path.Combine(Folder, "LastRun.xml")))
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub StartServiceBatRunsTheServiceUntilItsProcessEnds()
+        Dim controller As New ServiceController("PS-Disk Monitoring Utility")
+        Assert.Equal(ServiceControllerStatus.Stopped, controller.Status)
+
+        Process.Start(New ProcessStartInfo(Path.Combine(Folder, "Start Service.bat")) With {.UseShellExecute = False}).WaitForExit()
+        Assert.True(WaitFor(Function() controller.Status = ServiceControllerStatus.Running))
+
+        Dim lockFile As String = Path.Combine(Path.GetTempPath(), "PS-Disk_Monitoring_Utility.lock")
+        Dim id As String = File.ReadAllText(lockFile).Trim()
+        Assert.Contains("mono-service", File.ReadAllText("/proc/" & id & "/cmdline"))
+        Process.Start("kill", id).WaitForExit()
+        Assert.True(WaitFor(Function() controller.Status = ServiceControllerStatus.Stopped))
+        ' A kill before mono-service has set its handlers leaves the lock file, which stops the next start.
+        File.Delete(lockFile)
+    End Sub
+
+    Private Shared Function WaitFor(ByVal condition As Func(Of Boolean)) As Boolean
+        For attempt As Integer = 1 To 100
+            If condition() Then Return True
+            Thread.Sleep(100)
+        Next
+        Return False
+    End Function
 End Class
