@@ -53,6 +53,21 @@ Public Class SettingsWindowTests
     End Sub
 
     <Fact>
+    Public Sub OpeningTheWindowLoadsTheSavedSettingsAndChecksTheirDrives()
+        SaveSettings("-", "30 %")
+        Using form As New HardDisk.frmSettings()
+            form.Show()
+            Dim drives As Windows.Forms.CheckedListBox = form.Controls.Find("chkdrive", True)(0)
+            Assert.Equal(DriveInfo.GetDrives()(0).Name, drives.Items(0))
+            Assert.True(drives.GetItemChecked(0))
+            Assert.Equal("testserver", form.Controls.Find("txtservername", True)(0).Text)
+            Assert.Equal("alerts@example.com", form.Controls.Find("txtalert", True)(0).Text)
+            Assert.Equal("30 %", form.Controls.Find("cmbpercent", True)(0).Text)
+            Assert.Equal("05", form.Controls.Find("cmbdminutes", True)(0).Text)
+        End Using
+    End Sub
+
+    <Fact>
     Public Sub ViewOfAMissingSettingsFileReturnsTheErrorAndLogsIt()
         File.Delete(Path.Combine(Folder, "XML", "Setting.xml"))
 
