@@ -7,9 +7,9 @@ Public Class SettingsWindowTests
     Private Shared ReadOnly Folder As String = Path.GetDirectoryName(GetType(HardDisk.clsSettings).Assembly.Location)
 
     ''' <summary>Saves one settings row as frmSettings.assignvalues builds it, through clsSettings.Update.</summary>
-    Friend Shared Function SaveSettings(ByVal drivename As String, ByVal percent As String, Optional ByVal cc As String = "", Optional ByVal lastRun As String = "") As String
+    Friend Shared Function SaveSettings(ByVal drivename As String, ByVal percent As String, Optional ByVal lastRun As String = "") As String
         Directory.CreateDirectory(Path.Combine(Folder, "XML"))
-        Dim values As New Dictionary(Of String, String) From {{"servername", "testserver"}, {"devices", "-1"}, {"alertemail", "alerts@example.com"}, {"CC", cc}, {"smtpserver", "localhost"}, {"smtpusername", "monitor"}, {"dailyhours", "03"}, {"dailyminutes", "05"}, {"percent", percent}, {"drivename", drivename}}
+        Dim values As New Dictionary(Of String, String) From {{"servername", "testserver"}, {"devices", "-1"}, {"alertemail", "alerts@example.com"}, {"smtpserver", "localhost"}, {"smtpusername", "monitor"}, {"dailyhours", "03"}, {"dailyminutes", "05"}, {"percent", percent}, {"drivename", drivename}}
         Dim settings As New HardDisk.clsSettings()
         settings.dtTable = OneRow(values, "servername devices alertemail CC BCC smtpserver smtpusername smtpuserpassword dailyhours dailyminutes dailyampm weeklyday weeklyhours weeklyminutes weeklyampm monthlyday monthlyhours monthlyminutes monthlyampm percent drivename")
         settings.dtLastRun = OneRow(New Dictionary(Of String, String) From {{"LastRun", If(lastRun = "", Date.Now.AddHours(-2).ToString(), lastRun)}}, "LastRun")
