@@ -1,6 +1,6 @@
 ' Stand-in for WMI (System.Management): Mono's copy throws NotImplementedException on every query.
 ' Win32_LogicalDisk comes from this machine's drives; every other class comes from WMI.xml beside
-' this assembly, a DataSet XML with its schema inline: a table a class, a row an instance.
+' this assembly, a DataSet XML (a table a class, a row an instance), with its schema inline for byte columns.
 Imports System.Data
 Imports System.Globalization
 Imports System.IO
