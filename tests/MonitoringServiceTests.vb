@@ -73,7 +73,7 @@ Public Class MonitoringServiceTests
         WriteWmiData()
         Using server As New SmtpSink()
             SettingsWindowTests.SaveSettings("--Q:", "100 %")
-            Call NewService().drives()
+            Assert.True(NewService().drives())
 
             Assert.Equal(2, server.Messages.Count)
             Assert.Contains("Could not find Drive Q:", server.Messages(0))
@@ -96,7 +96,7 @@ Public Class MonitoringServiceTests
 
             ' With the threshold below the drive's free share, the report has no low-space line.
             SettingsWindowTests.SaveSettings("-", "0 %")
-            Call NewService().drives()
+            Assert.True(NewService().drives())
             Assert.Equal(3, server.Messages.Count)
             Assert.DoesNotContain("free space", server.Messages(2))
         End Using

@@ -76,6 +76,7 @@ Public Class SettingsWindowTests
         Assert.Contains("Setting.xml", result)
         Assert.Contains("Form Name : View settings", LastLogEntry())
         Assert.Contains("Setting.xml", LastLogEntry())
+        Assert.False(New HardDisk.frmSettings().drives())
     End Sub
 
     <Fact>
@@ -95,13 +96,13 @@ Public Class SettingsWindowTests
     Public Sub DrivesMailsAMissingDriveAndADriveAtOrBelowTheThreshold()
         Using server As New SmtpSink()
             SaveSettings("--Q:", "100 %")
-            Call New HardDisk.frmSettings().drives()
+            Assert.True(New HardDisk.frmSettings().drives())
             Assert.Equal(2, server.Messages.Count)
             Assert.Contains("Could not find Drive Q:", server.Messages(0))
             Assert.Contains("testserver  Drive has less than 100 % free space", server.Messages(1))
 
             SaveSettings("-", "0 %")
-            Call New HardDisk.frmSettings().drives()
+            Assert.True(New HardDisk.frmSettings().drives())
             Assert.Equal(2, server.Messages.Count)
         End Using
     End Sub

@@ -437,6 +437,7 @@ Public Class frmSettings
                         End If
                     Next
                 Next
+                Return True
             Else
                 Error_Handler_File("View Settings", "Error in getting data from setting file")
                 Return False

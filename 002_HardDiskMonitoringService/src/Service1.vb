@@ -219,6 +219,7 @@ Public Class Service1
                     modpublic.Error_Handler_File("Send Email", "Error in sending Email")
                 End If
                 oDiskLogEMail = Nothing
+                Return True
 
             Else
                 modpublic.Error_Handler_File("View Settings", "Error in getting data from setting file")
