@@ -20,11 +20,12 @@ Public Class SettingsWindowTests
     Private Shared Function OneRow(ByVal values As Dictionary(Of String, String), ByVal columns As String) As DataTable
         Dim table As New DataTable()
         Dim row As DataRow
-        For Each column As String In columns.Split(" "c)
+        Dim names As String() = columns.Split(" "c)
+        For Each column As String In names
             table.Columns.Add(column)
         Next
         row = table.NewRow()
-        For Each column As String In columns.Split(" "c)
+        For Each column As String In names
             row(column) = If(values.ContainsKey(column), values(column), "")
         Next
         table.Rows.Add(row)
