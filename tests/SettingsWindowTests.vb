@@ -6,15 +6,19 @@ Public Class SettingsWindowTests
 
     Private Shared ReadOnly Folder As String = Path.GetDirectoryName(GetType(HardDisk.clsSettings).Assembly.Location)
 
-    ''' <summary>Saves one settings row as frmSettings.assignvalues builds it, through clsSettings.Update.</summary>
-    Friend Shared Function SaveSettings(ByVal drivename As String, ByVal percent As String, Optional ByVal lastRun As String = "") As String
+    ''' <summary>
+    ''' Saves one settings row as frmSettings.assignvalues builds it, through clsSettings.Update, with
+    ''' the time 03:05 under the daily, weekly or monthly schedule.
+    ''' </summary>
+    Friend Shared Function SaveSettings(ByVal drivename As String, ByVal percent As String, Optional ByVal lastRun As String = "", Optional ByVal schedule As String = "daily", Optional ByVal day As String = "") As HardDisk.clsSettings
         Directory.CreateDirectory(Path.Combine(Folder, "XML"))
-        Dim values As New Dictionary(Of String, String) From {{"servername", "testserver"}, {"devices", "-1"}, {"alertemail", "alerts@example.com"}, {"smtpserver", "localhost"}, {"smtpusername", "monitor"}, {"dailyhours", "03"}, {"dailyminutes", "05"}, {"percent", percent}, {"drivename", drivename}}
+        Dim values As New Dictionary(Of String, String) From {{"servername", "testserver"}, {"devices", "-1"}, {"alertemail", "alerts@example.com"}, {"smtpserver", "localhost"}, {"smtpusername", "monitor"}, {schedule & "hours", "03"}, {schedule & "minutes", "05"}, {schedule & "day", day}, {"percent", percent}, {"drivename", drivename}}
         Dim settings As New HardDisk.clsSettings()
         settings.dtTable = OneRow(values, "servername devices alertemail CC BCC smtpserver smtpusername smtpuserpassword dailyhours dailyminutes dailyampm weeklyday weeklyhours weeklyminutes weeklyampm monthlyday monthlyhours monthlyminutes monthlyampm percent drivename")
         settings.dtLastRun = OneRow(New Dictionary(Of String, String) From {{"LastRun", If(lastRun = "", Date.Now.AddHours(-2).ToString(), lastRun)}}, "LastRun")
         settings.dtLastEventLog = OneRow(New Dictionary(Of String, String) From {{"EventLogDate", Date.Today.AddDays(-1) & " 03:05:00 "}}, "EventLogDate")
-        Return settings.Update()
+        Assert.Equal("", settings.Update())
+        Return settings
     End Function
 
     Private Shared Function OneRow(ByVal values As Dictionary(Of String, String), ByVal columns As String) As DataTable
@@ -39,7 +43,8 @@ Public Class SettingsWindowTests
 
     <Fact>
     Public Sub SaveWritesTheThreeFilesThatViewReadsBack()
-        Assert.Equal("", SaveSettings("-", "10 %", lastRun:=Date.Today.AddDays(-1) & " 03:05:00 "))
+        ' A second save of the same tables, as when the first one failed.
+        Assert.Equal("", SaveSettings("-", "10 %", lastRun:=Date.Today.AddDays(-1) & " 03:05:00 ").Update())
 
         Dim settings As New HardDisk.clsSettings()
         Assert.Equal("", settings.View())
@@ -66,6 +71,21 @@ Public Class SettingsWindowTests
             Assert.Equal("30 %", form.Controls.Find("cmbpercent", True)(0).Text)
             Assert.Equal("05", form.Controls.Find("cmbdminutes", True)(0).Text)
         End Using
+    End Sub
+
+    <Fact>
+    Public Sub SaveInTheWindowKeepsAWeeklyScheduleLoadedFromTheSettings()
+        SaveSettings("-", "10 %", schedule:="weekly", day:="Wednesday")
+        Using form As New HardDisk.frmSettings(), answer As New Windows.Forms.Timer() With {.Interval = 200}
+            form.Show()
+            ' Save ends in a message box: the timer answers Cancel, so the service is not started.
+            AddHandler answer.Tick, Sub() Windows.Forms.Application.OpenForms(Windows.Forms.Application.OpenForms.Count - 1).DialogResult = Windows.Forms.DialogResult.Cancel
+            answer.Start()
+            form.GetType().GetMethod("btnsave_Click", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(form, {Nothing, Nothing})
+        End Using
+
+        Assert.Contains("<weeklyday>Wednesday</weeklyday>", File.ReadAllText(Path.Combine(Folder, "XML", "Setting.xml")))
+        Assert.Contains("<LastRun>" & Date.Today.AddDays(-1) & " 03:05:00 </LastRun>", File.ReadAllText(Path.Combine(Folder, "LastRun.xml")))
     End Sub
 
     <Fact>

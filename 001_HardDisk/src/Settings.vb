@@ -237,10 +237,10 @@ Public Class clsSettings
         Dim dsSave As New DataSet
 
         Try
-            ' A DataTable can belong to only one DataSet, and Add throws if this one is already in
-            ' another. With zero rows nothing is written, and the last-run and event-log files are
-            ' not written either.
-            If dtTable.Rows.Count > 0 Then dsSave.Tables.Add(dtTable)
+            ' A DataTable can belong to only one DataSet, so a copy is added and the table can be
+            ' saved again. With zero rows nothing is written, and the last-run and event-log files
+            ' are not written either.
+            If dtTable.Rows.Count > 0 Then dsSave.Tables.Add(dtTable.Copy())
             Dim dvSave As DataView
             Dim TABLENAME As String = "Value"
             If dsSave IsNot Nothing AndAlso _
@@ -266,7 +266,7 @@ Public Class clsSettings
     End Function
     Public Sub UpdateLastRun()
         Dim dsSave As New DataSet
-        If dtLastRun.Rows.Count > 0 Then dsSave.Tables.Add(dtLastRun)
+        If dtLastRun.Rows.Count > 0 Then dsSave.Tables.Add(dtLastRun.Copy())
         Dim dvSave As DataView
         Dim TABLENAME As String = "Value"
         If dsSave IsNot Nothing AndAlso _
@@ -279,7 +279,7 @@ Public Class clsSettings
     End Sub
     Public Sub UpdateLastEventLog()
         Dim dsSave As New DataSet
-        If dtLastEventLog.Rows.Count > 0 Then dsSave.Tables.Add(dtLastEventLog)
+        If dtLastEventLog.Rows.Count > 0 Then dsSave.Tables.Add(dtLastEventLog.Copy())
         Dim dvSave As DataView
         Dim TABLENAME As String = "Value"
         If dsSave IsNot Nothing AndAlso _
@@ -374,9 +374,12 @@ Public Class SendEMail
                 Mess.IsBodyHtml = True
                 ' With only a host given, the client uses its default port. The credentials are
                 ' sent even when both user and password are empty.
-                Dim sc As New Mail.SmtpClient(SMTPserver)
-                sc.Credentials = New System.Net.NetworkCredential(SMTPuser, SMTPpassword)
-                sc.Send(Mess)
+                Using Mess
+                    Using sc As New Mail.SmtpClient(SMTPserver)
+                        sc.Credentials = New System.Net.NetworkCredential(SMTPuser, SMTPpassword)
+                        sc.Send(Mess)
+                    End Using
+                End Using
             Else
                 Call Error_Handler_File("email Class", "Please enter necessary information to send Email")
                 Return ("Please enter alert to email id")

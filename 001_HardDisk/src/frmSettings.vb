@@ -146,20 +146,24 @@ Public Class frmSettings
 
         Dim sc As ServiceController
 
+        ' The hours and minutes of the checked schedule, since clearcontrol blanks the other groups.
+        Dim cmbhours As ComboBox = If(optweekly.Checked, cmbwhours, If(optmonthly.Checked, cmbmhours, cmbdhours))
+        Dim cmbminutes As ComboBox = If(optweekly.Checked, cmbwminutes, If(optmonthly.Checked, cmbmminutes, cmbdminutes))
+
         ' Yesterday's date, in the current culture's short date format, plus the chosen time. With
         ' cmbdam hidden and empty, this gives for example "… 09:30:00 " with a trailing space.
-        lastrun = Date.Today.AddDays(-1) & " " & cmbdhours.Text & ":" & cmbdminutes.Text & ":00 " & cmbdam.Text
-        lastEventLog = Date.Today.AddDays(-1) & " " & cmbdhours.Text & ":" & cmbdminutes.Text & ":00 " & cmbdam.Text
+        lastrun = Date.Today.AddDays(-1) & " " & cmbhours.Text & ":" & cmbminutes.Text & ":00 " & cmbdam.Text
+        lastEventLog = Date.Today.AddDays(-1) & " " & cmbhours.Text & ":" & cmbminutes.Text & ":00 " & cmbdam.Text
 
-        If cmbdhours.Text = "" Then
+        If cmbhours.Text = "" Then
             MessageBox.Show("Please select hours.", "Auto Disk Monitoring", MessageBoxButtons.OK, MessageBoxIcon.Information)
-            cmbdhours.Focus()
+            cmbhours.Focus()
             Exit Sub
         End If
 
-        If cmbdminutes.Text = "" Then
+        If cmbminutes.Text = "" Then
             MessageBox.Show("Please select minutes.", "Auto Disk Monitoring", MessageBoxButtons.OK, MessageBoxIcon.Information)
-            cmbdminutes.Focus()
+            cmbminutes.Focus()
             Exit Sub
         End If
 
@@ -175,13 +179,14 @@ Public Class frmSettings
 
         addcolumn()
         assignvalues()
-        If objSettings.Update() = "" Then
+        Dim str As String = objSettings.Update()
+        If str = "" Then
             If MessageBox.Show("Settings saved, Click ok to start the service.", "Auto Disk Monitoring", MessageBoxButtons.OKCancel, MessageBoxIcon.Information) = Windows.Forms.DialogResult.OK Then
                 sc = New ServiceController("PS-Disk Monitoring Utility")
                 Startservice()
             End If
         Else
-            MessageBox.Show(objSettings.Update(), "Auto Disk Monitoring", MessageBoxButtons.OK, MessageBoxIcon.Error)
+            MessageBox.Show(str, "Auto Disk Monitoring", MessageBoxButtons.OK, MessageBoxIcon.Error)
         End If
         Cursor.Current = Cursors.Default
     End Sub
