@@ -32,8 +32,9 @@ Public Class MonitoringServiceTests
     End Function
 
     ''' <summary>
-    ''' Two disks, each with its own SMART and threshold instances, and five event-log entries of
-    ''' which two match the service's query and are newer than a cutoff of yesterday.
+    ''' Two disks, each with its own SMART and threshold instances, a third with none, and six
+    ''' event-log entries of which three match the service's query and are newer than the cutoff of
+    ''' yesterday 03:05:00.
     ''' </summary>
     Private Shared Sub WriteWmiData()
         Dim wmi As New DataSet("WMI")
@@ -42,6 +43,7 @@ Public Class MonitoringServiceTests
         disks.Columns.Add("PNPDeviceID")
         disks.Rows.Add("First Disk", "IDE\DISK1")
         disks.Rows.Add("Second Disk", "IDE\DISK2")
+        disks.Rows.Add("Removable Disk", "USBSTOR\DISK3")
         Dim smart As DataTable = wmi.Tables.Add("MSStorageDriver_ATAPISmartData")
         smart.Columns.Add("InstanceName")
         For Each column As String In {"Reserved", "VendorSpecific", "VendorSpecific4"}
@@ -61,6 +63,7 @@ Public Class MonitoringServiceTests
             events.Columns.Add(column)
         Next
         events.Rows.Add("Disk", "Error", DmtfTime(Date.Now.AddHours(-1)), "", "", "Bad block on Harddisk0", "7")
+        events.Rows.Add("Disk", "Warning", DmtfTime(Date.Today.AddDays(-1).AddHours(3).AddMinutes(5).AddSeconds(30)), "", "", "Late in the cutoff minute", "51")
         events.Rows.Add("Ntfs", "Warning", DmtfTime(Date.Now.AddHours(-2)), "None", "SYSTEM", "Volume is dirty", "55")
         events.Rows.Add("Disk", "Error", DmtfTime(Date.Now.AddDays(-3)), "", "", "Old timeout", "11")
         events.Rows.Add("MySql", "Information", DmtfTime(Date.Now.AddHours(-1)), "", "", "Server started", "100")
@@ -85,7 +88,9 @@ Public Class MonitoringServiceTests
             Assert.DoesNotContain(">Temperature<", report)
             Assert.Contains("SMART Information for Disk : Second Disk", report)
             Assert.Contains(">Power_On_Hours_Count</Font></TD><TD><Font face=""tahoma"" size=""1.5"">95</Font>", report)
-            Assert.Contains("(2 Disk Events)", report)
+            Assert.DoesNotContain("SMART Information for Disk : Removable Disk", report)
+            Assert.Contains("(3 Disk Events)", report)
+            Assert.Contains("Late in the cutoff minute", report)
             Assert.Contains("Bad block on Harddisk0", report)
             Assert.Contains("Volume is dirty", report)
             Assert.DoesNotContain("Old timeout", report)
@@ -116,6 +121,21 @@ Public Class MonitoringServiceTests
             check.Invoke(service, {Nothing, Nothing})
             Assert.Single(server.Messages)
             Assert.Contains("<LastRun>" & Date.Today & " 03:05</LastRun>", File.ReadAllText(Path.Combine(Folder, "LastRun.xml")))
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub ScheduledCheckAfterAMissedMonthRecordsThisMonthsDay()
+        File.Delete(Path.Combine(Folder, "WMI.xml"))
+        Using server As New SmtpSink()
+            Dim service As Object = NewService()
+            SettingsWindowTests.SaveSettings("-", "100 %", lastRun:=Date.Now.AddMonths(-3).ToString(), schedule:="monthly", day:=If(Date.Today.Day = 31, "30", "31"))
+            service.GetType().GetMethod("Timer3_Elapsed", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(service, {Nothing, Nothing})
+
+            Assert.Single(server.Messages)
+            Dim lastRun As New DataSet()
+            lastRun.ReadXml(Path.Combine(Folder, "LastRun.xml"))
+            Assert.Equal(Date.Today.Month, CDate(lastRun.Tables(0).Rows(0)("LastRun")).Month)
         End Using
     End Sub
 

@@ -51,9 +51,12 @@ Public Class SendEMail
                 mailMessage.Subject = " " & strSubject & ": " & Date.Now & " "
                 mailMessage.Body = sBody
                 mailMessage.IsBodyHtml = True
-                Dim mailClient As New System.Net.Mail.SmtpClient(SMTPserver)
-                mailClient.Credentials = New System.Net.NetworkCredential(SMTPuser, SMTPpassword)
-                mailClient.Send(mailMessage)
+                Using mailMessage
+                    Using mailClient As New System.Net.Mail.SmtpClient(SMTPserver)
+                        mailClient.Credentials = New System.Net.NetworkCredential(SMTPuser, SMTPpassword)
+                        mailClient.Send(mailMessage)
+                    End Using
+                End Using
             Else
                 Error_Handler_File("email Class", "Please enter necessary information to send Email")
                 Return False
@@ -102,9 +105,9 @@ Public Class SendEMail
             Dim dtFetchedDate As Date
             For Each objMgmt In resultProcedure
                 dtFetchedDate = ManagementDateTimeConverter.ToDateTime(objMgmt("TimeGenerated").ToString())
-                ' Seconds are dropped before the comparison. For example, with a stored cutoff of
-                ' 10:15:30, an entry at 10:15:45 compares as 10:15:00 and is not included.
-                Dim DateMatchingString As String = dtFetchedDate.Date & " " & ManagementDateTimeConverter.ToDateTime(objMgmt("TimeGenerated")).ToShortTimeString
+                ' Compared to the second, as the stored cutoff is. For example, with a cutoff of
+                ' 10:15:30, an entry at 10:15:45 is included.
+                Dim DateMatchingString As String = dtFetchedDate.Date & " " & ManagementDateTimeConverter.ToDateTime(objMgmt("TimeGenerated")).ToLongTimeString
                 If DateTime.Compare(DateMatchingString, lastrundate) > 0 Then
                     Counter = Counter + 1
                     ' In VB a Nothing property value compares equal to "", so null categories and
@@ -183,9 +186,10 @@ Public Class SendEMail
                     mailMessage.Body = sBody
                     mailMessage.IsBodyHtml = True
 
-                    Dim mailClient As New System.Net.Mail.SmtpClient(SMTPserver)
-                    mailClient.Credentials = New System.Net.NetworkCredential(SMTPuser, SMTPpassword)
-                    mailClient.Send(mailMessage)
+                    Using mailClient As New System.Net.Mail.SmtpClient(SMTPserver)
+                        mailClient.Credentials = New System.Net.NetworkCredential(SMTPuser, SMTPpassword)
+                        mailClient.Send(mailMessage)
+                    End Using
                     ' This runs only after Send returns, so a failed send keeps the old cutoff and
                     ' the same entries are mailed next run. The new cutoff is the time of writing,
                     ' not the time of the newest entry.
@@ -200,6 +204,7 @@ Public Class SendEMail
             Error_Handler_File("email Class", ex.Message)
             Return False
         Finally
+            mailMessage.Dispose()
             mailMessage = Nothing
 
         End Try

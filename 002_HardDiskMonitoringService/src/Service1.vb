@@ -256,8 +256,8 @@ Public Class Service1
                     'If daily at is other than current run time then also sending report
                     ts = DateDiff(DateInterval.Hour, CDate(oSetting.LastRunTime), DateTime.Now)
                     ' Hours since the last recorded run. A value of exactly 24 means the scheduled
-                    ' slot falls in this hour, so the time of day is checked too. Values above 25
-                    ' mean a run was missed, and the report goes out at once.
+                    ' slot falls in this hour, so the time of day is checked too. Values of 25 or
+                    ' more mean a run was missed, and the report goes out at once.
                     If ts >= 24 And ts < 25 Then
                         ' Both sides of the comparison are built from time-only strings, so only
                         ' the time of day is compared and the date plays no part.
@@ -271,7 +271,7 @@ Public Class Service1
                             modpublic.ApplicationFlow("Updated Last Run File")
                             drives()
                         End If
-                    ElseIf ts > 25 Then
+                    ElseIf ts >= 25 Then
                         oSetting.UpdateLastRun(CDate(System.DateTime.Today) & " " & oSetting.DHours & ":" & oSetting.DMinutes)
                         drives()
                     End If
@@ -290,7 +290,7 @@ Public Class Service1
                                 oSetting.UpdateLastRun(CDate(System.DateTime.Today) & " " & oSetting.WHours & ":" & oSetting.WMinutes)
                                 drives()
                             End If
-                        ElseIf ts > 169 Then
+                        ElseIf ts >= 169 Then
                             oSetting.UpdateLastRun(CDate(System.DateTime.Today) & " " & oSetting.WHours & ":" & oSetting.WMinutes)
                             drives()
                         End If
@@ -331,9 +331,9 @@ Public Class Service1
                         If ts > 1 Then
 
                             If DateDiff(DateInterval.Month, CDate(oSetting.LastRunTime), DateTime.Now) >= 2 Then
-                                ' Builds the date as day/month/year. CDate reads it back using the
-                                ' current culture, so this assumes a day-first date format.
-                                Dim sLastRunDate As String = oSetting.MDays & "/" & System.DateTime.Today.Month.ToString.Trim & "/" & System.DateTime.Today.Year.ToString.Trim
+                                ' This month's day MDays, or its last day in a shorter month, in the
+                                ' current culture's short date format, as CDate reads it back.
+                                Dim sLastRunDate As String = DateSerial(System.DateTime.Today.Year, System.DateTime.Today.Month, Math.Min(CInt(oSetting.MDays), Date.DaysInMonth(System.DateTime.Today.Year, System.DateTime.Today.Month)))
 
                                 oSetting.UpdateLastRun(sLastRunDate & " " & oSetting.MHours & ":" & oSetting.MMinutes)
                                 drives()
@@ -374,10 +374,11 @@ Public Class Service1
                 dataTab.Rows.Add(row)
                 modpublic.ApplicationFlow("Adding Drive:" & a_WMI_Obj("Caption").ToString.Trim & " - Pnp ID:" & a_WMI_Obj("PNPDeviceID").ToString.Trim & " to datatable")
             Next a_WMI_Obj
-            ' On any error the Catch swallows the exception and the function returns Nothing.
+            ' On any error the Catch logs the exception and the function returns Nothing.
             ' GetSmartInfo then fails on Rows and returns False.
             Return dataTab
         Catch ex As Exception
+            modpublic.Error_Handler_File("GetPnpID", ex.Message)
         End Try
     End Function
 
@@ -415,6 +416,8 @@ Public Class Service1
             arrPnpID = GetPnpID()
             For i As Integer = 0 To arrPnpID.Rows.Count - 1
                 sPnpID = arrPnpID.Rows(i)("PNPID").ToString()
+                ' A blank attribute table, kept when no instance matches this disk, reports nothing.
+                VendorSpecificAttributes = New Byte(361) {}
                 attributeSearcher = New System.Management.ManagementObjectSearcher("root\WMI", "SELECT * FROM MSStorageDriver_ATAPISmartData")
                 modpublic.ApplicationFlow("SELECT * FROM MSStorageDriver_ATAPISmartData executes" & attributeSearcher.ToString)
                 threshSearcher = New System.Management.ManagementObjectSearcher("root\WMI", "SELECT * FROM MSStorageDriver_FailurePredictThresholds")
@@ -427,9 +430,8 @@ Public Class Service1
                     ' Pairs the SMART instance with this disk by comparing the start of
                     ' InstanceName with the PNP device id, ignoring case.
                     If Mid(attributeManagementObject("InstanceName").ToString, 1, sPnpID.ToString.Length).ToString.Trim.ToLower = sPnpID.ToString.Trim.ToLower Then
-                        ' If no instance matches, the arrays keep the previous disk's bytes, or
-                        ' stay Nothing on the first disk. The reads below then throw, and
-                        ' GetSmartInfo returns False.
+                        ' If no instance matches, as for a removable disk, the attribute table
+                        ' stays blank and the disk adds no rows.
                         Reserved = attributeManagementObject("Reserved")
                         modpublic.ApplicationFlow("Value of arrReserved:" & Reserved.ToString)
                         VendorSpecificAttributes = attributeManagementObject("VendorSpecific")
@@ -501,7 +503,7 @@ Public Class Service1
                                 Status = "Normal"
                             ElseIf Val(dValue) < Val(sThresh) Then
                                 Status = "Dangerous"
-                            ElseIf Val(dValue) - Val(sThresh) < 10 Then
+                            ElseIf Val(dValue) - Val(sThresh) <= 10 Then
                                 Status = "Warning"
                             End If
                             modpublic.ApplicationFlow(CStr(iCounter + 1) & ".Status:" & Status.ToString)
