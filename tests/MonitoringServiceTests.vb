@@ -108,7 +108,7 @@ Public Class MonitoringServiceTests
     End Sub
 
     <Fact>
-    Public Sub ScheduledCheckSendsTheReportOnlyWhenTheDailySlotIsDue()
+    Public Sub ScheduledCheckSendsTheReportOnlyWhenTheDailySlotIsDueOrAMonthWasMissed()
         File.Delete(Path.Combine(Folder, "WMI.xml"))
         Using server As New SmtpSink()
             Dim service As Object = NewService()
@@ -121,18 +121,11 @@ Public Class MonitoringServiceTests
             check.Invoke(service, {Nothing, Nothing})
             Assert.Single(server.Messages)
             Assert.Contains("<LastRun>" & Date.Today & " 03:05</LastRun>", File.ReadAllText(Path.Combine(Folder, "LastRun.xml")))
-        End Using
-    End Sub
 
-    <Fact>
-    Public Sub ScheduledCheckAfterAMissedMonthRecordsThisMonthsDay()
-        File.Delete(Path.Combine(Folder, "WMI.xml"))
-        Using server As New SmtpSink()
-            Dim service As Object = NewService()
+            ' A monthly day missed for months records this month's day, as a date CDate reads back.
             SettingsWindowTests.SaveSettings("-", "100 %", lastRun:=Date.Now.AddMonths(-3).ToString(), schedule:="monthly", day:=If(Date.Today.Day = 31, "30", "31"))
-            service.GetType().GetMethod("Timer3_Elapsed", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(service, {Nothing, Nothing})
-
-            Assert.Single(server.Messages)
+            check.Invoke(service, {Nothing, Nothing})
+            Assert.Equal(2, server.Messages.Count)
             Dim lastRun As New DataSet()
             lastRun.ReadXml(Path.Combine(Folder, "LastRun.xml"))
             Assert.Equal(Date.Today.Month, CDate(lastRun.Tables(0).Rows(0)("LastRun")).Month)
