@@ -52,12 +52,12 @@ Public Class MonitoringServiceTests
         ' Start_Reallocation_Sector_Count 100 against 95 is Warning, Temperature 100 against 20 is
         ' Normal, Current_Pending_Sector_Count 20 against 30 is Dangerous.
         smart.Rows.Add("IDE\DISK1_0", New Byte(0) {}, SmartBytes({5, 0, 100, 100}, {194, 0, 100, 90}, {197, 0, 20, 15}), New Byte(0) {})
-        ' Power_On_Hours_Count 100 against 95 is Warning; against the first disk's 0 it is Normal.
+        ' Power_On_Hours_Count 100 against 92 is Warning; the first disk's threshold there is 95.
         smart.Rows.Add("IDE\DISK2_0", New Byte(0) {}, SmartBytes({9, 0, 100, 99}), New Byte(0) {})
         Dim thresholds As DataTable = wmi.Tables.Add("MSStorageDriver_FailurePredictThresholds")
         thresholds.Columns.Add("VendorSpecific", GetType(Byte()))
         thresholds.Rows.Add(SmartBytes({5, 95, 0, 0}, {194, 20, 0, 0}, {197, 30, 0, 0}))
-        thresholds.Rows.Add(SmartBytes({9, 95, 0, 0}))
+        thresholds.Rows.Add(SmartBytes({9, 92, 0, 0}))
         Dim events As DataTable = wmi.Tables.Add("Win32_NTLogEvent")
         For Each column As String In {"SourceName", "Type", "TimeGenerated", "CategoryString", "User", "Message", "EventCode"}
             events.Columns.Add(column)
@@ -87,7 +87,7 @@ Public Class MonitoringServiceTests
             Assert.Contains(">Current_Pending_Sector_Count<", report)
             Assert.DoesNotContain(">Temperature<", report)
             Assert.Contains("SMART Information for Disk : Second Disk", report)
-            Assert.Contains(">Power_On_Hours_Count</Font></TD><TD><Font face=""tahoma"" size=""1.5"">95</Font>", report)
+            Assert.Contains(">Power_On_Hours_Count</Font></TD><TD><Font face=""tahoma"" size=""1.5"">92</Font>", report)
             Assert.DoesNotContain("SMART Information for Disk : Removable Disk", report)
             Assert.Contains("(3 Disk Events)", report)
             Assert.Contains("Late in the cutoff minute", report)

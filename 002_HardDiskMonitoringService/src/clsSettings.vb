@@ -240,15 +240,15 @@ Public Class clsSettings
 
     ''' <summary>
     ''' Writes dtTable to Setting.xml without a schema and returns False on any error. A DataTable
-    ''' can belong to only one DataSet, so Add throws if dtTable is already in one. An empty dtTable
-    ''' leaves ds with no tables, so Tables(0) throws and the Catch returns False.
+    ''' can belong to only one DataSet, so a copy is added and dtTable can be written again. An
+    ''' empty dtTable leaves ds with no tables, so Tables(0) throws and the Catch returns False.
     ''' </summary>
     Public Function Update() As Boolean
         Dim ds As New DataSet
         Try
 
             If dtTable.Rows.Count > 0 Then
-                ds.Tables.Add(dtTable)
+                ds.Tables.Add(dtTable.Copy())
             End If
 
             Dim strKey As String = "Value"
