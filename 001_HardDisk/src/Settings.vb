@@ -241,11 +241,8 @@ Public Class clsSettings
             ' saved again. With zero rows nothing is written, and the last-run and event-log files
             ' are not written either.
             If dtTable.Rows.Count > 0 Then dsSave.Tables.Add(dtTable.Copy())
-            Dim dvSave As DataView
-            Dim TABLENAME As String = "Value"
             If dsSave IsNot Nothing AndAlso _
                                  dsSave.Tables IsNot Nothing AndAlso dsSave.Tables.Count > 0 Then
-                dvSave = dsSave.Tables(0).DefaultView
                 If dsSave.Tables(0).Rows.Count > 0 Then
                     ' IgnoreSchema writes data only, so View reads the columns back by inference,
                     ' all as text. WriteXml does not create the XML subfolder, so a missing folder
@@ -267,11 +264,8 @@ Public Class clsSettings
     Public Sub UpdateLastRun()
         Dim dsSave As New DataSet
         If dtLastRun.Rows.Count > 0 Then dsSave.Tables.Add(dtLastRun.Copy())
-        Dim dvSave As DataView
-        Dim TABLENAME As String = "Value"
         If dsSave IsNot Nothing AndAlso _
                              dsSave.Tables IsNot Nothing AndAlso dsSave.Tables.Count > 0 Then
-            dvSave = dsSave.Tables(0).DefaultView
             If dsSave.Tables(0).Rows.Count > 0 Then
                 dsSave.WriteXml(_XMLPathLastRun, XmlWriteMode.IgnoreSchema)
             End If
@@ -280,11 +274,8 @@ Public Class clsSettings
     Public Sub UpdateLastEventLog()
         Dim dsSave As New DataSet
         If dtLastEventLog.Rows.Count > 0 Then dsSave.Tables.Add(dtLastEventLog.Copy())
-        Dim dvSave As DataView
-        Dim TABLENAME As String = "Value"
         If dsSave IsNot Nothing AndAlso _
                              dsSave.Tables IsNot Nothing AndAlso dsSave.Tables.Count > 0 Then
-            dvSave = dsSave.Tables(0).DefaultView
             If dsSave.Tables(0).Rows.Count > 0 Then
                 dsSave.WriteXml(_XMLPathLastEventLog, XmlWriteMode.IgnoreSchema)
             End If

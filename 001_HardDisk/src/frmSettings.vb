@@ -144,8 +144,6 @@ Public Class frmSettings
             Exit Sub
         End If
 
-        Dim sc As ServiceController
-
         ' The hours and minutes of the checked schedule, since clearcontrol blanks the other groups.
         Dim cmbhours As ComboBox = If(optweekly.Checked, cmbwhours, If(optmonthly.Checked, cmbmhours, cmbdhours))
         Dim cmbminutes As ComboBox = If(optweekly.Checked, cmbwminutes, If(optmonthly.Checked, cmbmminutes, cmbdminutes))
@@ -182,7 +180,6 @@ Public Class frmSettings
         Dim str As String = objSettings.Update()
         If str = "" Then
             If MessageBox.Show("Settings saved, Click ok to start the service.", "Auto Disk Monitoring", MessageBoxButtons.OKCancel, MessageBoxIcon.Information) = Windows.Forms.DialogResult.OK Then
-                sc = New ServiceController("PS-Disk Monitoring Utility")
                 Startservice()
             End If
         Else

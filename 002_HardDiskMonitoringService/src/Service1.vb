@@ -108,7 +108,6 @@ Public Class Service1
         Dim searcher As System.Management.ManagementObjectSearcher
         Dim queryObj As System.Management.ManagementObject
         Dim oSetting As New clsSettings
-        Dim sSmartInfo As String = ""
         Dim sSubjectMessage As String = ""
 
         Dim MailMessage As String
@@ -399,8 +398,6 @@ Public Class Service1
 
 
         Dim sAttributeName As String
-        Dim sAttributeValue As String
-        Dim sAttributeFlags As String
         Dim sWorst As Double
         Dim sThresh As Double
         Dim sDataHeader As String
@@ -475,12 +472,10 @@ Public Class Service1
                         ' Only ids listed in AttributeNames are reported. Any other attribute is
                         ' skipped silently.
                         If [Enum].IsDefined(GetType(AttributeNames), sAttributeIndex) = True Then
-                            sAttributeName = sAttributeIndex
-                            sAttributeValue = CType(sAttributeIndex, AttributeNames).ToString()
+                            sAttributeName = CType(sAttributeIndex, AttributeNames).ToString()
 
-                            modpublic.ApplicationFlow(CStr(iCounter + 1) & ".AttributeName:" & sAttributeValue.ToString)
+                            modpublic.ApplicationFlow(CStr(iCounter + 1) & ".AttributeName:" & sAttributeName.ToString)
 
-                            sAttributeFlags = VendorSpecificAttributes(ByteOffset + 1)
                             ' The threshold table uses the same entry layout, with the threshold
                             ' in byte 1 of each entry.
                             sThresh = VendorSpecificThresh(ByteOffset + 1)
@@ -510,7 +505,7 @@ Public Class Service1
                             ' Only attributes near or below their limit become rows, so a healthy
                             ' disk adds no table to the report.
                             If Status = "Warning" Or Status = "Dangerous" Then
-                                smallsHtml = smallsHtml & "<TR>" & "<TD><Font face=" & Chr(34) & "tahoma" & Chr(34) & " size=" & Chr(34) & "1.5" & Chr(34) & ">" & sAttributeValue & "</Font></TD>" & "<TD><Font face=" & Chr(34) & "tahoma" & Chr(34) & " size=" & Chr(34) & "1.5" & Chr(34) & ">" & CStr(sThresh) & "</Font></TD>" & "<TD><Font face=" & Chr(34) & "tahoma" & Chr(34) & " size=" & Chr(34) & "1.5" & Chr(34) & ">" & CStr(dValue) & "</Font></TD><TD><Font face=" & Chr(34) & "tahoma" & Chr(34) & " size=" & Chr(34) & "1.5" & Chr(34) & ">" & CStr(sWorst) & "</Font></TD>" & "<TD><Font face=" & Chr(34) & "tahoma" & Chr(34) & " size=" & Chr(34) & "1.5" & Chr(34) & ">" & Status & "</Font></TD>" & "</TR>"
+                                smallsHtml = smallsHtml & "<TR>" & "<TD><Font face=" & Chr(34) & "tahoma" & Chr(34) & " size=" & Chr(34) & "1.5" & Chr(34) & ">" & sAttributeName & "</Font></TD>" & "<TD><Font face=" & Chr(34) & "tahoma" & Chr(34) & " size=" & Chr(34) & "1.5" & Chr(34) & ">" & CStr(sThresh) & "</Font></TD>" & "<TD><Font face=" & Chr(34) & "tahoma" & Chr(34) & " size=" & Chr(34) & "1.5" & Chr(34) & ">" & CStr(dValue) & "</Font></TD><TD><Font face=" & Chr(34) & "tahoma" & Chr(34) & " size=" & Chr(34) & "1.5" & Chr(34) & ">" & CStr(sWorst) & "</Font></TD>" & "<TD><Font face=" & Chr(34) & "tahoma" & Chr(34) & " size=" & Chr(34) & "1.5" & Chr(34) & ">" & Status & "</Font></TD>" & "</TR>"
                                 modpublic.ApplicationFlow(arrPnpID.Rows(i)("Caption").ToString.Trim & ":" & smallsHtml)
                             End If
                         End If

@@ -251,11 +251,8 @@ Public Class clsSettings
                 ds.Tables.Add(dtTable.Copy())
             End If
 
-            Dim strKey As String = "Value"
             If Not ds Is Nothing Then
                 If Not ds.Tables Is Nothing Then
-                    Dim dv As DataView
-                    dv = ds.Tables(0).DefaultView
                     If ds.Tables(0).Rows.Count > 0 Then
                         ' IgnoreSchema writes data only. When View reads the file back, the column
                         ' types are inferred as strings.
@@ -289,11 +286,8 @@ Public Class clsSettings
         If dttable.Rows.Count > 0 Then
             ds.Tables.Add(dttable)
         End If
-        Dim strKey As String = "Value"
         If Not ds Is Nothing Then
             If Not ds.Tables Is Nothing Then
-                Dim dv As DataView
-                dv = ds.Tables(0).DefaultView
                 If ds.Tables(0).Rows.Count > 0 Then
                     ds.WriteXml(_XMLLastRun, XmlWriteMode.IgnoreSchema)
                 End If
@@ -382,12 +376,9 @@ Public Class clsSettings
         If dttable.Rows.Count > 0 Then
             ds.Tables.Add(dttable)
         End If
-        Dim strKey As String = "Value"
 
         If Not ds Is Nothing Then
             If Not ds.Tables Is Nothing Then
-                Dim dv As DataView
-                dv = ds.Tables(0).DefaultView
                 If ds.Tables(0).Rows.Count > 0 Then
                     ds.WriteXml(_XMLPathLastEventLog, XmlWriteMode.IgnoreSchema)
                 End If
