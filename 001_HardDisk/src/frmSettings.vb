@@ -50,8 +50,8 @@ Public Class frmSettings
             ' Devices holds 1-based positions in chkdrive joined with a leading "-", for example
             ' "-1-3". Split therefore yields {"", "1", "3"}, so the loop starts at 1 to skip the
             ' empty first element.
-            strDrivename = objSettings.Devices.ToString.Split("-")
-            strSavedDrivename = objSettings.Drivename.ToString.Split("-")
+            strDrivename = objSettings.Devices.Split("-")
+            strSavedDrivename = objSettings.Drivename.Split("-")
             For i As Integer = 1 To strDrivename.Length - 1
                 Try
                     ' The stored position is turned back into a list index, so "3" checks item 2.
@@ -371,7 +371,7 @@ Public Class frmSettings
             If objSettings.View() = "" Then
                 Dim strDrivename As String()
 
-                strDrivename = objSettings.Drivename.ToString.Split("-")
+                strDrivename = objSettings.Drivename.Split("-")
                 Dim i, j As Integer
                 Dim coll As String = ""
                 j = My.Computer.FileSystem.Drives.Count
@@ -400,7 +400,7 @@ Public Class frmSettings
                 ' mails, and each send result is written through Error_Handler_File.
                 For Each mbo In mos.Get()
                     For i = 1 To strDrivename.Length - 1
-                        If strDrivename(i).ToString = mbo("name") Then
+                        If strDrivename(i) = mbo("name") Then
                             ' The drive is not ready when no media is present, for example an
                             ' empty removable drive. That case sends the "not accessible" mail
                             ' instead of a space check. The separator cut off at Save is put back,

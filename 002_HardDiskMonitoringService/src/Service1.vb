@@ -121,7 +121,7 @@ Public Class Service1
                 Dim arrDrives() As String
                 ' Entries are compared with WMI names such as "C:", so each entry must include the
                 ' colon.
-                arrDrives = oSetting.Drivename.ToString.Split("-")
+                arrDrives = oSetting.Drivename.Split("-")
 
                 modpublic.ApplicationFlow("Getting drives from Hard Disk")
                 Dim j As Integer = 0
@@ -156,7 +156,7 @@ Public Class Service1
                     'Output the current status
 
                     For i As Integer = 1 To arrDrives.Length - 1
-                        If arrDrives(i).ToString = queryObj("name") Then
+                        If arrDrives(i) = queryObj("name") Then
                             ' FreeSpace is Nothing for a drive with no media. Such a drive is
                             ' logged and left out of the report.
                             If Not queryObj("FreeSpace") Is Nothing Then
@@ -202,8 +202,8 @@ Public Class Service1
                 Next
 
                 If GetSmartInfo() = True Then
-                    If sSmartHtml.ToString.Trim <> "" Then
-                        MailMessage = MailMessage & sSmartHtml.ToString.Trim
+                    If sSmartHtml.Trim <> "" Then
+                        MailMessage = MailMessage & sSmartHtml.Trim
                     End If
                 End If
 
@@ -266,12 +266,12 @@ Public Class Service1
                             ' LastRunTime is stored as today's date plus the scheduled time, not
                             ' the actual send time, so the next 24-hour window is measured from
                             ' the slot. For example, DHours 9 and DMinutes 30 store today at 9:30.
-                            oSetting.UpdateLastRun(CDate(System.DateTime.Today) & " " & oSetting.DHours & ":" & oSetting.DMinutes)
+                            oSetting.UpdateLastRun(System.DateTime.Today & " " & oSetting.DHours & ":" & oSetting.DMinutes)
                             modpublic.ApplicationFlow("Updated Last Run File")
                             drives()
                         End If
                     ElseIf ts >= 25 Then
-                        oSetting.UpdateLastRun(CDate(System.DateTime.Today) & " " & oSetting.DHours & ":" & oSetting.DMinutes)
+                        oSetting.UpdateLastRun(System.DateTime.Today & " " & oSetting.DHours & ":" & oSetting.DMinutes)
                         drives()
                     End If
                 End If
@@ -286,11 +286,11 @@ Public Class Service1
                         If ts >= 168 And ts < 169 Then
                             Dim sCheckTime As Date = Format(DateTime.Now, "hh:mm tt")
                             If sCheckTime >= CDate(oSetting.WHours & ":" & oSetting.WMinutes) Then
-                                oSetting.UpdateLastRun(CDate(System.DateTime.Today) & " " & oSetting.WHours & ":" & oSetting.WMinutes)
+                                oSetting.UpdateLastRun(System.DateTime.Today & " " & oSetting.WHours & ":" & oSetting.WMinutes)
                                 drives()
                             End If
                         ElseIf ts >= 169 Then
-                            oSetting.UpdateLastRun(CDate(System.DateTime.Today) & " " & oSetting.WHours & ":" & oSetting.WMinutes)
+                            oSetting.UpdateLastRun(System.DateTime.Today & " " & oSetting.WHours & ":" & oSetting.WMinutes)
                             drives()
                         End If
                     End If
@@ -315,11 +315,11 @@ Public Class Service1
                             'making sure that report runs with interval of 1 hour(we are checking different times as timer is running for every hour)
                             If ts >= 0 And ts < 60 Then
                                 If sCheckTime >= CDate(oSetting.MHours & ":" & oSetting.MMinutes) Then
-                                    oSetting.UpdateLastRun(CDate(System.DateTime.Today) & " " & oSetting.MHours & ":" & oSetting.MMinutes)
+                                    oSetting.UpdateLastRun(System.DateTime.Today & " " & oSetting.MHours & ":" & oSetting.MMinutes)
                                     drives()
                                 End If
                             ElseIf ts > 60 Then
-                                oSetting.UpdateLastRun(CDate(System.DateTime.Today) & " " & oSetting.MHours & ":" & oSetting.MMinutes)
+                                oSetting.UpdateLastRun(System.DateTime.Today & " " & oSetting.MHours & ":" & oSetting.MMinutes)
                                 drives()
                             End If
                         End If
@@ -426,7 +426,7 @@ Public Class Service1
                     modpublic.ApplicationFlow("For Loop for MsStorage")
                     ' Pairs the SMART instance with this disk by comparing the start of
                     ' InstanceName with the PNP device id, ignoring case.
-                    If Mid(attributeManagementObject("InstanceName").ToString, 1, sPnpID.ToString.Length).ToString.Trim.ToLower = sPnpID.ToString.Trim.ToLower Then
+                    If Mid(attributeManagementObject("InstanceName").ToString, 1, sPnpID.Length).Trim.ToLower = sPnpID.Trim.ToLower Then
                         ' If no instance matches, as for a removable disk, the attribute table
                         ' stays blank and the disk adds no rows.
                         Reserved = attributeManagementObject("Reserved")
@@ -474,7 +474,7 @@ Public Class Service1
                         If [Enum].IsDefined(GetType(AttributeNames), sAttributeIndex) = True Then
                             sAttributeName = CType(sAttributeIndex, AttributeNames).ToString()
 
-                            modpublic.ApplicationFlow(CStr(iCounter + 1) & ".AttributeName:" & sAttributeName.ToString)
+                            modpublic.ApplicationFlow(CStr(iCounter + 1) & ".AttributeName:" & sAttributeName)
 
                             ' The threshold table uses the same entry layout, with the threshold
                             ' in byte 1 of each entry.
@@ -494,18 +494,18 @@ Public Class Service1
                             ' example, 100 against 36 is Normal, 40 against 36 is Warning, and 30
                             ' against 36 is Dangerous. A value equal to its threshold counts as
                             ' Warning.
-                            If Val(dValue) - Val(sThresh) > 10 Then
+                            If dValue - sThresh > 10 Then
                                 Status = "Normal"
-                            ElseIf Val(dValue) < Val(sThresh) Then
+                            ElseIf dValue < sThresh Then
                                 Status = "Dangerous"
-                            ElseIf Val(dValue) - Val(sThresh) <= 10 Then
+                            ElseIf dValue - sThresh <= 10 Then
                                 Status = "Warning"
                             End If
-                            modpublic.ApplicationFlow(CStr(iCounter + 1) & ".Status:" & Status.ToString)
+                            modpublic.ApplicationFlow(CStr(iCounter + 1) & ".Status:" & Status)
                             ' Only attributes near or below their limit become rows, so a healthy
                             ' disk adds no table to the report.
                             If Status = "Warning" Or Status = "Dangerous" Then
-                                smallsHtml = smallsHtml & "<TR>" & "<TD><Font face=" & Chr(34) & "tahoma" & Chr(34) & " size=" & Chr(34) & "1.5" & Chr(34) & ">" & sAttributeName & "</Font></TD>" & "<TD><Font face=" & Chr(34) & "tahoma" & Chr(34) & " size=" & Chr(34) & "1.5" & Chr(34) & ">" & CStr(sThresh) & "</Font></TD>" & "<TD><Font face=" & Chr(34) & "tahoma" & Chr(34) & " size=" & Chr(34) & "1.5" & Chr(34) & ">" & CStr(dValue) & "</Font></TD><TD><Font face=" & Chr(34) & "tahoma" & Chr(34) & " size=" & Chr(34) & "1.5" & Chr(34) & ">" & CStr(sWorst) & "</Font></TD>" & "<TD><Font face=" & Chr(34) & "tahoma" & Chr(34) & " size=" & Chr(34) & "1.5" & Chr(34) & ">" & Status & "</Font></TD>" & "</TR>"
+                                smallsHtml = smallsHtml & "<TR>" & "<TD><Font face=" & Chr(34) & "tahoma" & Chr(34) & " size=" & Chr(34) & "1.5" & Chr(34) & ">" & sAttributeName & "</Font></TD>" & "<TD><Font face=" & Chr(34) & "tahoma" & Chr(34) & " size=" & Chr(34) & "1.5" & Chr(34) & ">" & sThresh & "</Font></TD>" & "<TD><Font face=" & Chr(34) & "tahoma" & Chr(34) & " size=" & Chr(34) & "1.5" & Chr(34) & ">" & dValue & "</Font></TD><TD><Font face=" & Chr(34) & "tahoma" & Chr(34) & " size=" & Chr(34) & "1.5" & Chr(34) & ">" & sWorst & "</Font></TD>" & "<TD><Font face=" & Chr(34) & "tahoma" & Chr(34) & " size=" & Chr(34) & "1.5" & Chr(34) & ">" & Status & "</Font></TD>" & "</TR>"
                                 modpublic.ApplicationFlow(arrPnpID.Rows(i)("Caption").ToString.Trim & ":" & smallsHtml)
                             End If
                         End If

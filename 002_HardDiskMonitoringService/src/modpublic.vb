@@ -28,7 +28,7 @@ Module modpublic
     Public Sub ApplicationFlow(ByVal sMessage As String)
 
         Dim Err_Writer As New StreamWriter(My.Application.Info.DirectoryPath & "\AppFlow.txt", True)
-        Err_Writer.WriteLine(Now().ToString.Trim & " : " & sMessage.ToString.Trim)
+        Err_Writer.WriteLine(Now().ToString.Trim & " : " & sMessage.Trim)
         Err_Writer.Close()
 
     End Sub
