@@ -3,7 +3,7 @@ Imports System.ServiceProcess
 Imports System.Threading
 
 ''' <summary>
-''' The monitoring service's jobs: the disk report, the scheduled check and the start from
+''' The monitoring service: the disk report, the scheduled check and the start from
 ''' Start Service.bat, with settings saved as the window saves them and WMI data in WMI.xml.
 ''' </summary>
 Public Class MonitoringServiceTests

@@ -1,5 +1,5 @@
 ''' <summary>
-''' The Settings program's jobs, through the classes its handlers call: the handlers themselves end
+''' The Settings program, through the classes its handlers call: the handlers themselves end
 ''' in modal message boxes.
 ''' </summary>
 Public Class SettingsWindowTests
