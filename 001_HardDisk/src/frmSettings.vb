@@ -29,7 +29,7 @@ Public Class frmSettings
         objport = New ManagementObjectSearcher("SELECT * FROM  Win32_DiskDrive")
 
         intpart = My.Computer.FileSystem.Drives.Count
-        Dim strDrivename As String()
+        Dim strDevices As String()
         Dim strSavedDrivename As String()
         For i As Integer = 1 To intpart
             If My.Computer.FileSystem.Drives(i - 1).DriveType = IO.DriveType.Fixed Or My.Computer.FileSystem.Drives(i - 1).DriveType = IO.DriveType.Removable Then
@@ -50,15 +50,15 @@ Public Class frmSettings
             ' Devices holds 1-based positions in chkdrive joined with a leading "-", for example
             ' "-1-3". Split therefore yields {"", "1", "3"}, so the loop starts at 1 to skip the
             ' empty first element.
-            strDrivename = objSettings.Devices.Split("-")
+            strDevices = objSettings.Devices.Split("-")
             strSavedDrivename = objSettings.Drivename.Split("-")
-            For i As Integer = 1 To strDrivename.Length - 1
+            For i As Integer = 1 To strDevices.Length - 1
                 Try
                     ' The stored position is turned back into a list index, so "3" checks item 2.
                     ' This only lines up if the filtered drive list has the same order as when the
                     ' settings were saved. If the list is now shorter, SetItemChecked throws, and
                     ' the message names the saved letter at the same position.
-                    chkdrive.SetItemChecked(CInt(strDrivename(i) - 1), True)
+                    chkdrive.SetItemChecked(CInt(strDevices(i) - 1), True)
                 Catch
                     MessageBox.Show(strSavedDrivename(i) & " drive has been removed from the system" & vbCrLf & "Please Update Settings", "Auto Disk Monitoring", MessageBoxButtons.OK, MessageBoxIcon.Error)
                 End Try
@@ -361,7 +361,7 @@ Public Class frmSettings
     ''' </summary>
     Public Function drives() As Boolean
         Try
-            Dim diskpart As Double = 0
+            Dim freespace As Double = 0
             Dim size As Double = 0
 
             Dim mos As New ManagementObjectSearcher("select * from Win32_LogicalDisk")
@@ -409,12 +409,12 @@ Public Class frmSettings
                                 ' Disks that report no FreeSpace value are skipped without any
                                 ' mail.
                                 If mbo("FreeSpace") IsNot Nothing Then
-                                    diskpart = mbo("FreeSpace")
+                                    freespace = mbo("FreeSpace")
                                     size = mbo("size")
 
                                     ' Worked example: 20 GB free of 100 GB gives "20.00", which is
                                     ' converted back to 20.
-                                    Dim percent As Double = ((diskpart * 100) / size).ToString("0.00")
+                                    Dim percent As Double = ((freespace * 100) / size).ToString("0.00")
                                     ' Percent must end in two characters to strip, as the " %" in
                                     ' the cmbpercent items does. "20 %" becomes 20, so exactly 20
                                     ' percent free still alerts.

@@ -171,10 +171,10 @@ Public Class Service1
 
                                 modpublic.ApplicationFlow("Size of Drive " & queryObj("name") & ":" & sngMySpaceOnDrive.ToString.Trim)
 
-                                Dim strFreePercent As Double = (sngMyFreeSpace * 100) / sngMySpaceOnDrive
+                                Dim dFreePercent As Double = (sngMyFreeSpace * 100) / sngMySpaceOnDrive
 
                                 ' Rounds to two decimals, so 12.3456 becomes 12.35.
-                                sPercentSpace = CDbl(strFreePercent.ToString("0.00"))
+                                sPercentSpace = CDbl(dFreePercent.ToString("0.00"))
 
                                 ' Drops the last two characters of Percent, so a setting stored as
                                 ' "15 %" compares as 15.
@@ -391,7 +391,7 @@ Public Class Service1
         Dim arrPnpID As DataTable
         Dim sPnpID As String
 
-        Dim Reserved() As Byte, VendorSpecificAttributes() As Byte, VendorSpecificThresh() As Byte, VendorSpecfic4() As Byte
+        Dim Reserved() As Byte, VendorSpecificAttributes() As Byte, VendorSpecificThresh() As Byte, VendorSpecific4() As Byte
         Dim dValue As Double
         Dim sAttributeIndex As Integer
         Dim Status As String
@@ -433,8 +433,8 @@ Public Class Service1
                         modpublic.ApplicationFlow("Value of arrReserved:" & Reserved.ToString)
                         VendorSpecificAttributes = attributeManagementObject("VendorSpecific")
                         modpublic.ApplicationFlow("Value of arrVendorSpecific:" & VendorSpecificAttributes.ToString)
-                        VendorSpecfic4 = attributeManagementObject("VendorSpecific4")
-                        modpublic.ApplicationFlow("Value of arrVendorSpecific4:" & VendorSpecfic4.ToString)
+                        VendorSpecific4 = attributeManagementObject("VendorSpecific4")
+                        modpublic.ApplicationFlow("Value of arrVendorSpecific4:" & VendorSpecific4.ToString)
                         Exit For
                     Else
                         ' After the loop, j is the position of the matching instance.
